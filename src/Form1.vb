@@ -217,7 +217,7 @@ Public Class Form1
             End If
         ElseIf strWorkMode = "Section" Then
             If Val(Label2.Text) < 100 Then
-                bytErr_no = 0
+                bytErr_no = 2
                 TextBox1.Focus()
                 Return False
             End If
