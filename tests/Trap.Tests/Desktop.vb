@@ -52,9 +52,9 @@ Public NotInheritable Class Desktop
         Return File.ReadAllText(Path.Combine(Folder, name))
     End Function
 
-    ''' <summary>The records of jwc_temp.txt, one a line.</summary>
-    Public Function Records() As String()
-        Return Read("jwc_temp.txt").Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+    ''' <summary>The non-empty lines of a file in the folder: the records of jwc_temp.txt, say.</summary>
+    Public Function Lines(name As String) As String()
+        Return Read(name).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     ''' <summary>Each window's text and its place on the screen.</summary>

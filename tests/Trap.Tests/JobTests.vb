@@ -16,7 +16,7 @@ Public Class JobTests
             d.Click("実　行")
             Assert.True(d.Exited())
             ' 350H.TXT turned 90 degrees about (1000,500) and moved there, in colour 2.
-            Assert.Equal({"lc2", "lt1", "1000 325 850 325", "850 325 850 675", "850 675 1000 675"}, d.Records())
+            Assert.Equal({"lc2", "lt1", "1000 325 850 325", "850 325 850 675", "850 675 1000 675"}, d.Lines("jwc_temp.txt"))
         End Using
     End Sub
 
@@ -34,7 +34,7 @@ Public Class JobTests
             For y = 400 To 1900 Step 300
                 expected.AddRange({"lc1", "lt1", $"-150 {y + 11} 150 {y + 11}", $"-150 {y - 11} 150 {y - 11}", $"ci -150 {y} 11", $"ci 150 {y} 11"})
             Next
-            Assert.Equal(expected, d.Records())
+            Assert.Equal(expected, d.Lines("jwc_temp.txt"))
         End Using
     End Sub
 
@@ -90,9 +90,8 @@ Public Class JobTests
             d.Click("実　行")
             Assert.True(d.Exited())
             ' 400H.TXT in colour 2, turned 90 degrees, as remembered.
-            Assert.Equal({"lc2", "lt1", "1000 300 850 300", "850 300 850 700", "850 700 1000 700"}, d.Records())
-            Dim saved = d.Read("trap.dat").Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-            Assert.Equal({Desktop.Title, "2", "1", "4"}, saved.Select(Function(l) l.Trim()))
+            Assert.Equal({"lc2", "lt1", "1000 300 850 300", "850 300 850 700", "850 700 1000 700"}, d.Lines("jwc_temp.txt"))
+            Assert.Equal({Desktop.Title, "2", "1", "4"}, d.Lines("trap.dat").Select(Function(l) l.Trim()))
         End Using
     End Sub
 

@@ -1,6 +1,6 @@
 ''' <summary>jwc_tenp_read on files of Jw_cad's format that each test writes.</summary>
 Public Class JwcTempReadTests
-    Private Shared Function Read(ParamArray lines As String()) As jwc_tenp_read
+    Friend Shared Function Read(ParamArray lines As String()) As jwc_tenp_read
         Dim file = Path.GetTempFileName()
         Dim reader As New jwc_tenp_read
         Try
