@@ -135,9 +135,9 @@ Public Class Form1
         Call Load_Setting()
         cmds = System.Environment.GetCommandLineArgs()      ' コマンドラインで指定された値を受け取る
 
-        ' Element 0 is the program path, so the mode is the first argument. Any value other than
-        ' "1" or "2" leaves strWorkMode empty.
-        Select Case cmds(1)
+        ' Element 0 is the program path, so the mode is the first argument. No argument, or any value
+        ' other than "1" or "2", leaves strWorkMode empty.
+        Select Case If(UBound(cmds) >= 1, cmds(1), "")
             Case "1"            'メインメニューからの呼び出し
                 RadioButton1.Checked = True
                 RadioButton2.Enabled = False
@@ -185,9 +185,9 @@ Public Class Form1
         End If
 
         Label2.Text = Hosei_Length
-        ' NumericUpDown1 only takes 1 to 30. That count needs a picked length from 700 up to just
-        ' under 9700.
-        NumericUpDown1.Value = MemoriSuu
+        ' NumericUpDown1 only takes 1 to 30, so a count outside that, from a picked length under 700
+        ' or from 9700 up, is brought to the nearest end and Calc shows the top gap it leaves.
+        NumericUpDown1.Value = Math.Min(Math.Max(MemoriSuu, NumericUpDown1.Minimum), NumericUpDown1.Maximum)
         TextBox1.Text = TekiyoLength
     End Sub
     Private Function InputCheck() As Boolean
@@ -262,10 +262,9 @@ Public Class Form1
         dblTargetX = CL.JwcTempData.SudtHeader.strHp(1, 2)
         dblTargetY = CL.JwcTempData.SudtHeader.strHp(2, 2)
         dblNagasa = kyori.Kyori(dblKitenX, dblKitenY, dblTargetX, dblTargetY)
-        ' Atan only returns -90 to 90. A second point to the left of the first gives the same
-        ' angle as the reverse direction. When both X values match, the Double division gives
-        ' ±Infinity, so the angle comes out as ±90.
-        dblKakudo = Math.Atan((dblTargetY - dblKitenY) / (dblTargetX - dblKitenX)) * 180 / 3.141592653589793#
+        ' Atan2 gives -180 to 180, so a second point to the left of the first points the angle
+        ' that way, and one straight above or below gives ±90.
+        dblKakudo = Math.Atan2(dblTargetY - dblKitenY, dblTargetX - dblKitenX) * 180 / 3.141592653589793#
         Label1.Text = Format(dblNagasa, "#,##0")
     End Sub
     Private Sub LabelTrabsfor()
@@ -420,7 +419,8 @@ Public Class Form1
             Case "Section"             'セクションモード
                 If Me.Make_Section = False Then Exit Sub
             Case Else
-                Stop
+                If Debugger.IsAttached Then Stop
+                Exit Sub
         End Select
         Call Write_tenp()
         Call Save_Setting()
@@ -485,11 +485,11 @@ Public Class Form1
         End If
         '-----	ブロックと組み合わせる	-----   
         For i = 0 To Val(NumericUpDown1.Value)
-            ' Parts are stepped along the picked angle. The lower end (TextBox1) is added to Y
-            ' only. Count n places n + 1 parts (i = 0..n). With base (0,0), an angle of 90,
+            ' Parts are stepped along the picked angle, starting the lower end (TextBox1) from the
+            ' base. Count n places n + 1 parts (i = 0..n). With base (0,0), an angle of 90,
             ' spacing 300, a lower end of 400 and 5 rungs, Y runs 400, 700 … 1900.
-            dblX1 = dblKitenX + Math.Cos(dblKakudo * 3.141592653589793# / 180) * Val(NumericUpDown2.Value) * i
-            dblY1 = dblKitenY + Val(TextBox1.Text) + Math.Sin(dblKakudo * 3.141592653589793# / 180) * Val(NumericUpDown2.Value) * i
+            dblX1 = dblKitenX + Math.Cos(dblKakudo * 3.141592653589793# / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
+            dblY1 = dblKitenY + Math.Sin(dblKakudo * 3.141592653589793# / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
             ' Each part is turned by the angle chosen in ComboBox11, not by the picked angle used
             ' for spacing.
             Call Element_Data_Set(jwc_Tenp, dblX1, dblY1, dblKatamuki, 0, 0, , intLineColor)     '料理の実行 

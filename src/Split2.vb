@@ -23,10 +23,10 @@ Module Split2
 				'次の分割開始文字位置は区切り文字列の次の文字から
 				iStart = iEnd + Len(strDelimiter)
 				'区切り文字が続く間は読み飛ばす
-				Do While Mid(strSrc, iStart, 1) = strDelimiter
+				Do While Mid(strSrc, iStart, Len(strDelimiter)) = strDelimiter
 					' Splitting "a,,b" on "," gives {"a","b"}, but a leading delimiter still
 					' yields an empty first entry.
-					iStart = iStart + 1
+					iStart = iStart + Len(strDelimiter)
 				Loop
 			End If
 			'分割終了文字位置が0じゃない間はループ

@@ -573,7 +573,7 @@ Public Class jwc_tenp_read
         Catch ex As Exception
             FileClose(fh)
             MessageBox.Show(ex.Message)
-            Debugger.Break()
+            If Debugger.IsAttached Then Debugger.Break()
             Return False
         Finally
             FileClose(fh)
@@ -627,7 +627,7 @@ Public Class jwc_tenp_read
         Dim strBuff2() As String
         Dim strTempBuff As String
 
-        strBuffAppend = Split(Strings.LTrim(strbuff), " ")
+        strBuffAppend = Split(Strings.LTrim(strbuff), " ", 6)
 
         Select Case strType
 
@@ -672,7 +672,7 @@ Public Class jwc_tenp_read
                     ' Long form, read as in Get_Text: fields 1 to 4 of the split type text give
                     ' width, height, spacing and colour, and the type becomes "0".
                     Case Else
-                        strBuff2 = Split(JwcTempData.SudtHeader.strMojiType, " ")
+                        strBuff2 = Split(strTempBuff, " ")
                         JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.dblWide = Val(strBuff2(1))
                         JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.dblHight = Val(strBuff2(2))
                         JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.dblKankaku = Val(strBuff2(3))
@@ -681,7 +681,7 @@ Public Class jwc_tenp_read
                 End Select
 
                 ' Field 0 is the tag itself (ch, cv and so on), kept as the text attribute. Fields
-                ' 1 to 4 are position and extent, and field 5 is the string.
+                ' 1 to 4 are position and extent, and field 5, the rest of the line, is the string.
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.strMojiZoukusei = strBuffAppend(0)
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.intKyokusen = Val(JwcTempData.SudtHeader.intKyokusenNo)
@@ -733,7 +733,7 @@ Public Class jwc_tenp_read
                 Else
                     JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtSen.intLw = Val(JwcTempData.SudtHeader.strLineWide)
                 End If
-                JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtSen.intZukeiZokusei = JwcTempData.SudtHeader.strZukeiType
+                JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtSen.intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtSen.intKyokusen = JwcTempData.SudtHeader.intKyokusenNo
 
             Case Else
@@ -832,7 +832,7 @@ Public Class jwc_tenp_read
                 JwcTempData.SudtSolid(UBound(JwcTempData.SudtSolid)).dblY4 = CDbl(strBuffAppend(8))
         End Select
 
-        JwcTempData.SudtSolid(UBound(JwcTempData.SudtSolid)).intZukeiZokusei = JwcTempData.SudtHeader.strZukeiType
+        JwcTempData.SudtSolid(UBound(JwcTempData.SudtSolid)).intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
         JwcTempData.SudtSolid(UBound(JwcTempData.SudtSolid)).intKyokusen = JwcTempData.SudtHeader.intKyokusenNo
 
     End Sub
@@ -876,7 +876,7 @@ Public Class jwc_tenp_read
         Else
             JwcTempData.Sudtten(UBound(JwcTempData.Sudtten)).intLw = Val(JwcTempData.SudtHeader.strLineWide)
         End If
-        JwcTempData.Sudtten(UBound(JwcTempData.Sudtten)).intZukeiZokusei = JwcTempData.SudtHeader.strZukeiType
+        JwcTempData.Sudtten(UBound(JwcTempData.Sudtten)).intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
         JwcTempData.Sudtten(UBound(JwcTempData.Sudtten)).intKyokusen = JwcTempData.SudtHeader.intKyokusenNo
 
     End Sub
@@ -891,7 +891,7 @@ Public Class jwc_tenp_read
         Dim strTempBuff As String
 
         ReDim Preserve JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji) + 1)
-        strBuffAppend = Strings.Split(Strings.LTrim(strBuff), " ")
+        strBuffAppend = Strings.Split(Strings.LTrim(strBuff), " ", 6)
 
         If JwcTempData.SudtHeader.strGlay = "" Then
             JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).shtGLayer = Val("&h" + JwcTempData.SudtHeader.strDefGlay)
@@ -928,11 +928,11 @@ Public Class jwc_tenp_read
                 JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).dblKankaku = Val(JwcTempData.SudtHeader.strHcd(Val(JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).strType)))
                 JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).shtColor = Val(JwcTempData.SudtHeader.strHcc(Val(JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).strType)))
 
-            ' Any other type is the long form. The header type text is split on spaces, fields 1
-            ' to 4 give width, height, spacing and colour, and the record is then marked as type
-            ' "0".
+            ' Any other type is the long form. The chosen type text, per-element or default, is split
+            ' on spaces, fields 1 to 4 give width, height, spacing and colour, and the record is then
+            ' marked as type "0".
             Case Else
-                strBuff2 = Split(JwcTempData.SudtHeader.strMojiType, " ")
+                strBuff2 = Split(strTempBuff, " ")
                 JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).dblWide = Val(strBuff2(1))
                 JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).dblHight = Val(strBuff2(2))
                 JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).dblKankaku = Val(strBuff2(3))
@@ -1009,7 +1009,7 @@ Public Class jwc_tenp_read
         Else
             JwcTempData.SudtEnko(UBound(JwcTempData.SudtEnko)).intLw = Val(JwcTempData.SudtHeader.strLineWide)
         End If
-        JwcTempData.SudtEnko(UBound(JwcTempData.SudtEnko)).intZukeiZokusei = JwcTempData.SudtHeader.strZukeiType
+        JwcTempData.SudtEnko(UBound(JwcTempData.SudtEnko)).intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
         JwcTempData.SudtEnko(UBound(JwcTempData.SudtEnko)).intKyokusen = JwcTempData.SudtHeader.intKyokusenNo
 
     End Sub
@@ -1055,7 +1055,7 @@ Public Class jwc_tenp_read
         Else
             JwcTempData.SudtSen(UBound(JwcTempData.SudtSen)).intLw = Val(JwcTempData.SudtHeader.strLineWide)
         End If
-        JwcTempData.SudtSen(UBound(JwcTempData.SudtSen)).intZukeiZokusei = JwcTempData.SudtHeader.strZukeiType
+        JwcTempData.SudtSen(UBound(JwcTempData.SudtSen)).intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
         JwcTempData.SudtSen(UBound(JwcTempData.SudtSen)).intKyokusen = JwcTempData.SudtHeader.intKyokusenNo
 
     End Sub

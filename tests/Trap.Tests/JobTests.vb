@@ -96,7 +96,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub StartChecksEndTheProgramWhenItCannotGoOn()
+    Public Sub StartChecksEndTheProgramWhenItCannotGoOnAndAStartWithoutModeDrawsNothing()
         ' No jwc_temp.txt.
         Using d As New Desktop("1", Nothing)
             d.Click("OK")
@@ -116,6 +116,14 @@ Public Class JobTests
             d.Click("実　行")
             d.Click("OK")
             Assert.True(d.Exited())
+            Assert.Equal(Desktop.Picked(100, "hp1 0 0"), d.Read("jwc_temp.txt"))
+        End Using
+        ' No mode: the form opens all the same, and 実行 writes nothing.
+        Using d As New Desktop("", Desktop.Picked(100, "hp1 0 0"))
+            d.Choose(Desktop.Colour, 0)
+            d.Choose(Desktop.Angle, 0)
+            d.Click("実　行")
+            Assert.True(d.Has("実　行"))
             Assert.Equal(Desktop.Picked(100, "hp1 0 0"), d.Read("jwc_temp.txt"))
         End Using
     End Sub

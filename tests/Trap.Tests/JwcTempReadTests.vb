@@ -54,30 +54,33 @@ Public Class JwcTempReadTests
 
     <Fact>
     Public Sub TextsTakeAPresetSizeOrTheLongFormAndDimensionsPairALineWithItsText()
-        Dim data = Read("hq", "hcw 2 3 4", "hch 5 6 7", "hcd 0 0.5 1", "hcc 1 2 3", "cn2", "#",
-                        "ch 10 20 30 0 ""abc", "cn0 5 6 1 7", "ch 1 2 3 4 ""de",
-                        "ms1", " 0 0 100 0", "ch 50 5 20 0 ""100", "#", " 1 1 2 2").JwcTempData
+        ' The long form is the default; texts keep their spaces.
+        Dim data = Read("hq", "hcw 2 3 4", "hch 5 6 7", "hcd 0 0.5 1", "hcc 1 2 3", "cn0 5 6 1 7", "#",
+                        "ms1", " 0 0 100 0", "ch 50 5 20 0 ""1 000", "#",
+                        "ch 1 2 3 4 ""d e", "cn2", "ch 10 20 30 0 ""abc", " 1 1 2 2").JwcTempData
         Assert.Equal(2, UBound(data.SudtMoji))
-        With data.SudtMoji(1)
+        With data.SudtMoji(2)
             Assert.Equal({3.0, 6, 0.5, 2}, { .dblWide, .dblHight, .dblKankaku, .shtColor})
             Assert.Equal({10.0, 20, 30, 0}, { .dblX1, .dblY1, .dbl_LX, .dbl_LY})
             Assert.Equal({"abc", "ch", "2"}, { .strString, .strMojiZoukusei, .strType})
         End With
-        With data.SudtMoji(2)
+        With data.SudtMoji(1)
             Assert.Equal({5.0, 6, 1, 7}, { .dblWide, .dblHight, .dblKankaku, .shtColor})
-            Assert.Equal({"de", "0"}, { .strString, .strType})
+            Assert.Equal({"d e", "0"}, { .strString, .strType})
         End With
         ' After "ms" a line and the text after it make one dimension, until the next "#".
         Assert.Equal(1, UBound(data.SudtSunpou))
         Assert.Equal({0.0, 0, 100, 0}, {data.SudtSunpou(1).SudtSen.dblX1, data.SudtSunpou(1).SudtSen.dblY1, data.SudtSunpou(1).SudtSen.dblX2, data.SudtSunpou(1).SudtSen.dblY2})
-        Assert.Equal("100", data.SudtSunpou(1).SudtMoji.strString)
+        Assert.Equal({"1 000", "0"}, {data.SudtSunpou(1).SudtMoji.strString, data.SudtSunpou(1).SudtMoji.strType})
+        Assert.Equal(5.0, data.SudtSunpou(1).SudtMoji.dblWide)
         Assert.Equal(1, UBound(data.SudtSen))
         Assert.Equal(2.0, data.SudtSen(1).dblY2)
     End Sub
 
     <Fact>
     Public Sub PointsAndSolidsTakeTheFieldsThatTheirRecordsCarry()
-        Dim data = Read("hq", "pn2", "#", "pt 5 6", "pt 1 2 1.5 45 3",
+        ' A figure attribute line such as z1 goes before the records.
+        Dim data = Read("hq", "pn2", "#", "z1", "pt 5 6", "pt 1 2 1.5 45 3",
                         "sl 0 0 10 0", "sl 0 0 10 0 10 10", "sl 0 0 10 0 10 10 0 10", "sc 1 2 3 4 5 6 7 8").JwcTempData
         Assert.Equal(2, UBound(data.Sudtten))
         With data.Sudtten(1)
