@@ -1,6 +1,6 @@
 Module Split2
 	'指定した文字列(区切り文字列)で文字列を分割する関数(split)
-	Public Function a(ByVal strSrc As String, ByVal strDelimiter As String) As String()
+	Public Function SplitSkipRepeats(ByVal strSrc As String, ByVal strDelimiter As String) As String()
 		Dim iStart As Integer '分割開始文字位置
 		Dim iLevel As Integer '分割した数-1を返す
 		Dim iEnd As Integer '分割終了文字位置
@@ -31,7 +31,7 @@ Module Split2
 			End If
 			'分割終了文字位置が0じゃない間はループ
 		Loop While iEnd <> 0
-		a = stSplit
+		SplitSkipRepeats = stSplit
 	End Function
 
 

@@ -417,7 +417,7 @@ Public Class jwc_tenp_read
                                 JwcTempData.SudtHeader.strHcd = strBuff.Split(" ")
                                 Exit Select
                             Case "hcc"                                                              '文字基本色
-                                JwcTempData.SudtHeader.strHcc = Split2.a(strBuff, " ")                                                                  '文字基本色情報　　　（文字列）
+                                JwcTempData.SudtHeader.strHcc = Split2.SplitSkipRepeats(strBuff, " ")                                                                  '文字基本色情報　　　（文字列）
                                 Exit Select
                             Case "fil"                                                              'JWTEMPファイル名称
                                 JwcTempData.SudtHeader.strJwc_Temp_FileName = VB.Mid(strBuff, 6)
@@ -445,7 +445,7 @@ Public Class jwc_tenp_read
                         strTempBuff = VB.Left(strBuff, 2)
                         Select Case strTempBuff
                             Case "hp"                                                               '表示倍率
-                                JwcTempData.SudtHeader.strHp1 = Split2.a(strBuff, " ")
+                                JwcTempData.SudtHeader.strHp1 = Split2.SplitSkipRepeats(strBuff, " ")
                                 ' ReDim Preserve can only resize the last dimension. That is why
                                 ' strHp keeps the three fields in the first dimension and one
                                 ' column per hp line. Column 0 from Header.Initialize stays empty,
@@ -844,7 +844,7 @@ Public Class jwc_tenp_read
     Private Sub Get_Point(ByVal strBuff As String)
         Dim strBuffAppend() As String
         ReDim Preserve JwcTempData.Sudtten(UBound(JwcTempData.Sudtten) + 1)
-        strBuffAppend = Split2.a(Trim(strBuff), " ")
+        strBuffAppend = Split2.SplitSkipRepeats(Trim(strBuff), " ")
 
 
         '点（ＣＯＭ）軸座標データー
