@@ -211,9 +211,9 @@ Public Class jwc_tenp_read
     Function Jwc_Temp_Get(ByVal strFileName As String) As Boolean
         Dim fh As Integer
         Dim strBuff As String
-        Dim Condition1 As Boolean = False       '点SW、 At "#" Condition1 = True
-        Dim Condition2 As Boolean = False       '寸法線SW、 At "ms"  Condition2 =True
-        Dim Condition3 As Boolean               'At "pl"  Condition3 =True
+        Dim blnKobetsuMode As Boolean = False       '点SW、 At "#" blnKobetsuMode = True
+        Dim blnSunpouMode As Boolean = False       '寸法線SW、 At "ms"  blnSunpouMode =True
+        Dim blnKyokusenMode As Boolean               'At "pl"  blnKyokusenMode =True
         Dim intGlay, intLay As Integer          'グレイナンバー、レイヤーナンバー
         Dim strTempBuff As String
         Dim strTempBuff1() As String
@@ -252,9 +252,9 @@ Public Class jwc_tenp_read
                     Case 1
                         Select Case strBuff
                             Case "#"                                                    'ＪＷＣタグ
-                                Condition1 = True
-                                Condition2 = False
-                                Condition3 = False
+                                blnKobetsuMode = True
+                                blnSunpouMode = False
+                                blnKyokusenMode = False
                                 Exit Select
                         End Select
 
@@ -265,7 +265,7 @@ Public Class jwc_tenp_read
                         ' A two-character line is compared whole.
                         Select Case strBuff.Substring(0, 2)
                             Case "pl"                                                      '寸法矢線（ Ｐｒｉｍａｒｙ Ｌｉｎｅ )
-                                Condition3 = True
+                                blnKyokusenMode = True
                                 '図形属性をカウント
                                 JwcTempData.SudtHeader.intKyokusenNo = JwcTempData.SudtHeader.intKyokusenNo + 1
                                 Exit Select
@@ -292,8 +292,8 @@ Public Class jwc_tenp_read
                                 ' Before the first "#" line these settings are the header
                                 ' defaults. After it they are per-element values, and an empty one
                                 ' falls back to the default in each Get_ routine. Nothing in this
-                                ' method sets Condition1 back to False.
-                                If Condition1 = True Then
+                                ' method sets blnKobetsuMode back to False.
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strGlay = VB.Right(strBuff, 1)
                                 Else
                                     JwcTempData.SudtHeader.strDefGlay = VB.Right(strBuff, 1)
@@ -302,7 +302,7 @@ Public Class jwc_tenp_read
                                 Exit Select
 
                             Case "ly"                                                           'レイヤー
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strLay = VB.Right(strBuff, 1)
                                 Else
                                     JwcTempData.SudtHeader.strDefLay = VB.Right(strBuff, 1)
@@ -310,7 +310,7 @@ Public Class jwc_tenp_read
 
                                 Exit Select
                             Case "lc"                                                           '線色
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strLineColor = VB.Mid(strBuff, 3)
 
                                 Else
@@ -319,7 +319,7 @@ Public Class jwc_tenp_read
 
                                 Exit Select
                             Case "lt"                                                           '線種
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strLineType = VB.Right(strBuff, 1)
                                 Else
                                     JwcTempData.SudtHeader.strDefLineType = VB.Right(strBuff, 1)
@@ -327,7 +327,7 @@ Public Class jwc_tenp_read
 
                                 Exit Select
                             Case "lw"                                                           '線幅
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strLineWide = VB.Right(strBuff, 1)
                                 Else
                                     JwcTempData.SudtHeader.strDefLineWide = VB.Right(strBuff, 1)
@@ -335,7 +335,7 @@ Public Class jwc_tenp_read
 
                                 Exit Select
                             Case "cn"                                                           '文字種
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strMojiType = VB.Mid(strBuff, 3)
                                 Else
                                     JwcTempData.SudtHeader.strDefMojiType = VB.Mid(strBuff, 3)
@@ -343,7 +343,7 @@ Public Class jwc_tenp_read
 
                                 Exit Select
                             Case "cc"                                                           '文字基点
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strMojiKiten = VB.Right(strBuff, 1)
                                 Else
                                     JwcTempData.SudtHeader.strDefMojiKiten = VB.Right(strBuff, 1)
@@ -354,7 +354,7 @@ Public Class jwc_tenp_read
                                 ' Dimension mode stays on until the next "#" line. Until then,
                                 ' text lines and space-prefixed line records go to Get_Sunpou
                                 ' instead of Get_Text and Get_Sen.
-                                Condition2 = True
+                                blnSunpouMode = True
 
                                 Exit Select
                             Case "pn"                                                           '点の色
@@ -378,7 +378,7 @@ Public Class jwc_tenp_read
                             ' begins with "0". That is not a preset number, so text records take
                             ' the long form.
                             Case "cn0"                                                              '文字種
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strMojiType = VB.Mid(strBuff, 3)
                                 Else
                                     JwcTempData.SudtHeader.strDefMojiType = VB.Mid(strBuff, 3)
@@ -388,7 +388,7 @@ Public Class jwc_tenp_read
                                 Exit Select
 
                             Case "cn1"                                                              '文字種
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strMojiType = VB.Mid(strBuff, 3)
                                 Else
                                     JwcTempData.SudtHeader.strDefMojiType = VB.Mid(strBuff, 3)
@@ -426,7 +426,7 @@ Public Class jwc_tenp_read
                             ' The case literal is "cn" followed by a double quote. Mid(strBuff, 4)
                             ' takes the font name after the quote.
                             Case "cn"""                                                             '文字フォント
-                                If Condition1 = True Then
+                                If blnKobetsuMode = True Then
                                     JwcTempData.SudtHeader.strFontName = VB.Mid(strBuff, 4)
                                 Else
                                     JwcTempData.SudtHeader.strDefFontName = VB.Mid(strBuff, 4)
@@ -473,7 +473,7 @@ Public Class jwc_tenp_read
                                 Exit Select
 
                             Case "ch", "cv", "cs", "cr", "co", "cp", "ct", "ck", "cz", "c2"         '文字寸法情報
-                                If Condition2 = True Then
+                                If blnSunpouMode = True Then
                                     Get_Sunpou(strBuff, "T")
                                 Else
                                     Get_Text(strBuff)
@@ -551,7 +551,7 @@ Public Class jwc_tenp_read
                             ' A line that starts with a space is a line record. In dimension mode
                             ' it opens a new dimension entry instead of a plain line.
                             Case " "                                                               '線情報
-                                If Condition2 = True Then
+                                If blnSunpouMode = True Then
                                     Get_Sunpou(strBuff, "L")
                                 Else
                                     Get_Sen(strBuff)
