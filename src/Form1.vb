@@ -104,30 +104,30 @@ Public Class Form1
         ' 現在の寸法色状態
         Call GetSunpoState()
         '-----	Jwwのレジストリーから色情報を取得	-----
-        Dim intJwwColor_Data() As String
+        Dim strJwwColor_Data() As String
         ' Without registry colours, the colour combo keeps its default background.
         If JwwColor.GetColor = True Then
             blnColorCahngeMode = True
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor01)   '作業
-            ColorType(1) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor02)   '作業
-            ColorType(2) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor03)   '作業
-            ColorType(3) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor04)   '作業
-            ColorType(4) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor05)   '作業
-            ColorType(5) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor06)   '作業
-            ColorType(6) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor07)   '作業
-            ColorType(7) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor08)   '作業
-            ColorType(8) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor09)   '作業
-            ColorType(9) = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
-            intJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor00)   '背景色
-            BackColorType = System.Drawing.Color.FromArgb(intJwwColor_Data(0), intJwwColor_Data(1), intJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor01)   '作業
+            ColorType(1) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor02)   '作業
+            ColorType(2) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor03)   '作業
+            ColorType(3) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor04)   '作業
+            ColorType(4) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor05)   '作業
+            ColorType(5) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor06)   '作業
+            ColorType(6) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor07)   '作業
+            ColorType(7) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor08)   '作業
+            ColorType(8) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor09)   '作業
+            ColorType(9) = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
+            strJwwColor_Data = ColorName(JwwColor.JwwColorType.strColor00)   '背景色
+            BackColorType = System.Drawing.Color.FromArgb(strJwwColor_Data(0), strJwwColor_Data(1), strJwwColor_Data(2))
         Else
             blnColorCahngeMode = False
         End If
