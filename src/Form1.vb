@@ -264,7 +264,7 @@ Public Class Form1
         dblNagasa = kyori.Kyori(dblKitenX, dblKitenY, dblTargetX, dblTargetY)
         ' Atan2 gives -180 to 180, so a second point to the left of the first points the angle
         ' that way, and one straight above or below gives ±90.
-        dblKakudo = Math.Atan2(dblTargetY - dblKitenY, dblTargetX - dblKitenX) * 180 / 3.141592653589793#
+        dblKakudo = Math.Atan2(dblTargetY - dblKitenY, dblTargetX - dblKitenX) * 180 / Math.PI
         Label1.Text = Format(dblNagasa, "#,##0")
     End Sub
     Private Sub LabelTrabsfor()
@@ -488,8 +488,8 @@ Public Class Form1
             ' Parts are stepped along the picked angle, starting the lower end (TextBox1) from the
             ' base. Count n places n + 1 parts (i = 0..n). With base (0,0), an angle of 90,
             ' spacing 300, a lower end of 400 and 5 rungs, Y runs 400, 700 … 1900.
-            dblX1 = dblKitenX + Math.Cos(dblKakudo * 3.141592653589793# / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
-            dblY1 = dblKitenY + Math.Sin(dblKakudo * 3.141592653589793# / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
+            dblX1 = dblKitenX + Math.Cos(dblKakudo * Math.PI / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
+            dblY1 = dblKitenY + Math.Sin(dblKakudo * Math.PI / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
             ' Each part is turned by the angle chosen in ComboBox11, not by the picked angle used
             ' for spacing.
             Call Element_Data_Set(jwc_Tenp, dblX1, dblY1, dblKatamuki, 0, 0, , intLineColor)     '料理の実行 
