@@ -99,8 +99,7 @@ Public Class Form1
                 Exit Sub
             End If
         End If
-        If JwwSunpo.GetSunpo() = True Then
-        End If
+        Call JwwSunpo.GetSunpo()
         ' 現在の寸法色状態
         Call GetSunpoState()
         '-----	Jwwのレジストリーから色情報を取得	-----
@@ -240,7 +239,7 @@ Public Class Form1
             ' This is the top gap: length minus the lower end minus spacing × count. For example,
             ' 2000 - 400 - 300 × 5 = 100. InputCheck reads this label text back, so the label must
             ' be current before Button1 runs.
-            Label2.Text = dblNagasa - Val(TextBox1.Text) - Val(NumericUpDown2.Value) * Val(NumericUpDown1.Value)
+            Label2.Text = dblNagasa - Val(TextBox1.Text) - NumericUpDown2.Value * NumericUpDown1.Value
             ' This uses the same threshold as the Section check in InputCheck, so red means the
             ' run will be refused.
             If Val(Label2.Text) < 100 Then
@@ -248,7 +247,7 @@ Public Class Form1
             Else
                 Label2.BackColor = System.Drawing.Color.Transparent
             End If
-            Label14.Text = Format(Val(NumericUpDown2.Value) * Val(NumericUpDown1.Value), "#,##0")
+            Label14.Text = Format(NumericUpDown2.Value * NumericUpDown1.Value, "#,##0")
         Else
             Label2.Text = ""
             Label2.BackColor = System.Drawing.Color.Transparent
@@ -484,12 +483,12 @@ Public Class Form1
             Exit Function
         End If
         '-----	ブロックと組み合わせる	-----   
-        For i = 0 To Val(NumericUpDown1.Value)
+        For i = 0 To NumericUpDown1.Value
             ' Parts are stepped along the picked angle, starting the lower end (TextBox1) from the
             ' base. Count n places n + 1 parts (i = 0..n). With base (0,0), an angle of 90,
             ' spacing 300, a lower end of 400 and 5 rungs, Y runs 400, 700 … 1900.
-            dblX1 = dblKitenX + Math.Cos(dblKakudo * Math.PI / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
-            dblY1 = dblKitenY + Math.Sin(dblKakudo * Math.PI / 180) * (Val(TextBox1.Text) + Val(NumericUpDown2.Value) * i)
+            dblX1 = dblKitenX + Math.Cos(dblKakudo * Math.PI / 180) * (Val(TextBox1.Text) + NumericUpDown2.Value * i)
+            dblY1 = dblKitenY + Math.Sin(dblKakudo * Math.PI / 180) * (Val(TextBox1.Text) + NumericUpDown2.Value * i)
             ' Each part is turned by the angle chosen in ComboBox11, not by the picked angle used
             ' for spacing.
             Call Element_Data_Set(jwc_Tenp, dblX1, dblY1, dblKatamuki, 0, 0, , intLineColor)     '料理の実行 

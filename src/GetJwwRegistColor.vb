@@ -21,7 +21,7 @@ Public Class GetJwwRegistColor
     ''' Returns exactly what GetRegistry returns.
     ''' </summary>
     Public Function GetColor() As Boolean
-        If GetRegistry() Then Return True Else Return False
+        Return GetRegistry()
     End Function
     Public Function GetRegistry() As Boolean
         Dim objRegistryKey As RegistryKey

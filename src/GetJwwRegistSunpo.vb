@@ -58,7 +58,7 @@ Public Class GetJwwRegistSunpo
     ''' Returns exactly what GetRegistry returns.
     ''' </summary>
     Public Function GetSunpo() As Boolean
-        If GetRegistry() Then Return True Else Return False
+        Return GetRegistry()
     End Function
     ''' <summary>
     ''' Returns False when either key is missing. If SUNPO exists but Font does not, the numeric

@@ -684,7 +684,7 @@ Public Class jwc_tenp_read
                 ' 1 to 4 are position and extent, and field 5, the rest of the line, is the string.
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.strMojiZoukusei = strBuffAppend(0)
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
-                JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.intKyokusen = Val(JwcTempData.SudtHeader.intKyokusenNo)
+                JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.intKyokusen = JwcTempData.SudtHeader.intKyokusenNo
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.intKiten = Val(JwcTempData.SudtHeader.strMojiKiten)
 
                 JwcTempData.SudtSunpou(UBound(JwcTempData.SudtSunpou)).SudtMoji.dblX1 = Val(strBuffAppend(1))
@@ -942,7 +942,7 @@ Public Class jwc_tenp_read
 
         JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).strMojiZoukusei = strBuffAppend(0)
         JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).intZukeiZokusei = Val(JwcTempData.SudtHeader.strZukeiType)
-        JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).intKyokusen = Val(JwcTempData.SudtHeader.intKyokusenNo)
+        JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).intKyokusen = JwcTempData.SudtHeader.intKyokusenNo
         JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).intKiten = Val(JwcTempData.SudtHeader.strMojiKiten)
 
         JwcTempData.SudtMoji(UBound(JwcTempData.SudtMoji)).dblX1 = Val(strBuffAppend(1))
@@ -960,7 +960,7 @@ Public Class jwc_tenp_read
     Private Sub Get_Circle(ByVal strBuff As String)
         Dim strBuffAppend() As String
         ReDim Preserve JwcTempData.SudtEnko(UBound(JwcTempData.SudtEnko) + 1)
-        strBuffAppend = Split(Strings.LTrim((strBuff)), " ")
+        strBuffAppend = Split(Strings.LTrim(strBuff), " ")
         '円　（ＣＩ）軸座標データー
         'ci_0 3080.0956   4277.5688   271.62191  0.0          270.0
         'ci_1 6794.3291   3389.2236   247.93349  0.0          359.99997
